@@ -536,9 +536,10 @@ By using this installer, you agree that:
         ' membership and the cron entry.
         installScript.AppendLine("INSTALL_USER=""$SUDO_USER""")
         installScript.AppendLine("if [ -z ""$INSTALL_USER"" ]; then")
-        ' logname reports the terminal's login name. If it fails, $USER is used, which is root
-        ' when the script runs as root.
-        installScript.AppendLine("  INSTALL_USER=""$(logname 2>/dev/null || echo $USER)""")
+        ' pkexec sets no SUDO_USER but passes the invoking account's number in PKEXEC_UID, which
+        ' id turns into a name. Otherwise logname reports the terminal's login name. If both fail,
+        ' $USER is used, which is root when the script runs as root.
+        installScript.AppendLine("  INSTALL_USER=""$(id -un ""$PKEXEC_UID"" 2>/dev/null || logname 2>/dev/null || echo $USER)""")
         installScript.AppendLine("fi")
         installScript.AppendLine("echo ""Installing for user: $INSTALL_USER""")
         ' The values are single-quoted by BashQuote, so characters such as $, spaces or backticks
@@ -896,12 +897,13 @@ By using this installer, you agree that:
         installScript.AppendLine("  sleep 5")
         installScript.AppendLine()
         installScript.AppendLine("  echo ""Creating admin account...""")
-        ' The single-quoted JSON in the -d argument is broken open around each shell variable so
-        ' its value is spliced in. "|| true" keeps a failed request from ending the run under set
-        ' -e.
+        ' The JSON in the -d argument is built here, with each value encoded as a JSON string and
+        ' the whole body single-quoted by BashQuote, so spaces, quotes and backslashes in the
+        ' values reach the server intact. "|| true" keeps a failed request from ending the run
+        ' under set -e.
         installScript.AppendLine("  curl -X POST http://localhost:" & MaskedTextBox14.Text & "/api/v1/auths/signup \")
         installScript.AppendLine("    -H ""Content-Type: application/json"" \")
-        installScript.AppendLine("    -d '{""email"":""'$AI_ADMIN_EMAIL'"",""password"":""'$AI_ADMIN_PASS'"",""name"":""'$AI_NAME' Admin""}' || true")
+        installScript.AppendLine("    -d " & BashQuote("{""email"":" & HttpUtility.JavaScriptStringEncode(MaskedTextBox7.Text, True) & ",""password"":" & HttpUtility.JavaScriptStringEncode(MaskedTextBox6.Text, True) & ",""name"":" & HttpUtility.JavaScriptStringEncode(MaskedTextBox8.Text & " Admin", True) & "}") & " || true")
         installScript.AppendLine()
         installScript.AppendLine("  echo ""Downloading default model (this may take several minutes)...""")
         ' docker exec targets the container by the name "ollama", so the compose file must keep

@@ -45,6 +45,22 @@ Public Class Form1Tests
         Return CStr(GetType(Form1).GetMethod("GenerateDockerCompose", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Form, Nothing))
     End Function
 
+    ''' <summary>Feeds script to bash through a pipe, so with no terminal, SUDO_USER unset and the name/value pairs set; returns what it prints.</summary>
+    Private Shared Function Bash(script As String, ParamArray environment As String()) As String
+        Dim start As New ProcessStartInfo("bash") With {.UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True}
+        start.EnvironmentVariables.Remove("SUDO_USER")
+        For i = 0 To environment.Length - 1 Step 2
+            start.EnvironmentVariables(environment(i)) = environment(i + 1)
+        Next
+        Using shell = Process.Start(start)
+            shell.StandardInput.Write(script)
+            shell.StandardInput.Close()
+            Dim output = shell.StandardOutput.ReadToEnd()
+            shell.WaitForExit()
+            Return output
+        End Using
+    End Function
+
     <Fact>
     Public Sub ProgramStartsWithItsDefaults()
         Assert.Equal("Core AI Installer GT v1.0.0.1", Form.Text)
@@ -124,6 +140,26 @@ Public Class Form1Tests
         Assert.True(answers.FolderDialogShown)
         Assert.Equal(4, answers.Messages.Count)
         Assert.Empty(Directory.GetFileSystemEntries(Target))
+    End Sub
+
+    <Fact>
+    Public Sub InstallScriptFindsThePkexecUserAndSignsUpWithValidJson()
+        Form.Button5.PerformClick()
+        Form.MaskedTextBox8.Text = "Nova AI"
+        Form.MaskedTextBox6.Text = "p""a\s s'1"
+        Form.MaskedTextBox5.Text = Form.MaskedTextBox6.Text
+        CreateInstaller(Target)
+        Dim script = File.ReadAllText(Path.Combine(Assert.Single(Directory.GetDirectories(Target)), "install.sh"))
+
+        Dim user = Regex.Match(script, "INSTALL_USER=""\$SUDO_USER""\n[\s\S]*?\nfi\n").Value
+        Assert.Equal("nobody", Bash(user & "echo ""$INSTALL_USER""", "PKEXEC_UID", "65534", "USER", "root").Trim())
+
+        Dim values = String.Join(vbLf, Regex.Matches(script, "^AI_\w+=.*$", RegexOptions.Multiline).Cast(Of Match).Select(Function(m) m.Value))
+        Dim signup = Regex.Match(script, "  curl -X POST [^\n]*/auths/signup \\\n[\s\S]*?\|\| true\n").Value
+        Dim json As New YamlStream()
+        json.Load(New StringReader(Bash("curl() { while [ $# -gt 0 ]; do [ ""$1"" = -d ] && printf '%s' ""$2""; shift; done; }" & vbLf & values & vbLf & signup)))
+        Dim fields = CType(json.Documents(0).RootNode, YamlMappingNode).Children.ToDictionary(Function(f) f.Key.ToString(), Function(f) f.Value.ToString())
+        Assert.Equal({"admin@admin.com", "p""a\s s'1", "Nova AI Admin"}, {fields("email"), fields("password"), fields("name")})
     End Sub
 
     <Theory>
