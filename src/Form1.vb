@@ -46,9 +46,10 @@ Public Class Form1
         ComboBox3.Items.Clear()
         ' Steps of 0.25 are exact in binary floating point, so the loop reaches 2.5 without drift.
         ' It yields nine entries: 0.50, 0.75, 1.00 … 2.50. Index 2 is "1.00", which is the index
-        ' Button4 and Button5 use.
+        ' Button4 and Button5 use. The invariant culture keeps the decimal point under every
+        ' system culture.
         For speed As Double = 0.5 To 2.5 Step 0.25
-            ComboBox3.Items.Add(speed.ToString("0.00"))
+            ComboBox3.Items.Add(speed.ToString("0.00", Globalization.CultureInfo.InvariantCulture))
         Next
         ' This selects by text, so it only works because the loop formatted the entries with
         ' "0.00". An entry formatted as "1" would not match and would leave nothing selected.

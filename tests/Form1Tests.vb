@@ -162,6 +162,20 @@ Public Class Form1Tests
         Assert.Equal({"admin@admin.com", "p""a\s s'1", "Nova AI Admin"}, {fields("email"), fields("password"), fields("name")})
     End Sub
 
+    <Fact>
+    Public Sub SpeedsKeepTheirPointUnderACommaCulture()
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Using german As New Form1()
+                german.Show()
+                Assert.Equal("1.00", german.ComboBox3.SelectedItem)
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+
     <Theory>
     <InlineData("MaskedTextBox2", "", "Admin User Name is required.")>
     <InlineData("MaskedTextBox4", "other", "Admin Password and Confirm Password do not match.")>
