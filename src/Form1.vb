@@ -1126,9 +1126,9 @@ By using this installer, you agree that:
     ''' <summary>
     ''' Unlike the Linux script, this is a single pass with no stage file. If Docker Desktop is
     ''' missing, the script installs it and exits, asking for a restart and a second run, and the
-    ''' Test-Path check lets that second run continue. The compose, SearXNG and start-script texts
-    ''' are embedded in single-quoted here-strings, so they are literal, and only ${SERVER_IP} is
-    ''' replaced at run time.
+    ''' Test-Path check lets that second run continue. The compose and SearXNG texts are embedded
+    ''' in single-quoted here-strings, so they are literal, and only ${SERVER_IP} is replaced at run
+    ''' time.
     ''' </summary>
     Private Sub GenerateWindowsInstaller(outputFolder As String)
         ' Generate install.ps1 (Windows PowerShell installer)
@@ -1242,8 +1242,11 @@ By using this installer, you agree that:
         installScript.AppendLine("Write-Host ""Generating docker-compose.yaml..."" -ForegroundColor Yellow")
         ' Text between @' and '@ is literal in PowerShell, so the ${SERVER_IP} and $ placeholders
         ' inside the compose text survive until the -replace below.
+        ' As in install.sh, Append followed by AppendLine puts the closing '@ at the start of its own
+        ' line even when the text has no final newline; PowerShell ends a here-string only there.
         installScript.AppendLine("$dockerCompose = @'")
         installScript.Append(GenerateDockerCompose())
+        installScript.AppendLine()
         installScript.AppendLine("'@")
         installScript.AppendLine()
         installScript.AppendLine("# Replace SERVER_IP placeholder with detected IP")
@@ -1254,11 +1257,13 @@ By using this installer, you agree that:
         installScript.AppendLine("Write-Host ""Generating SearXNG configuration..."" -ForegroundColor Yellow")
         installScript.AppendLine("$searxngCompose = @'")
         installScript.Append(GenerateSearxngCompose())
+        installScript.AppendLine()
         installScript.AppendLine("'@")
         installScript.AppendLine("$searxngCompose | Out-File -FilePath ""$searxngPath\docker-compose.yml"" -Encoding UTF8")
         installScript.AppendLine()
         installScript.AppendLine("$searxngSettings = @'")
         installScript.Append(GenerateSearxngSettings())
+        installScript.AppendLine()
         installScript.AppendLine("'@")
         installScript.AppendLine("$searxngSettings | Out-File -FilePath ""$searxngPath\searxng\settings.yml"" -Encoding UTF8")
         installScript.AppendLine()
@@ -1292,12 +1297,14 @@ By using this installer, you agree that:
         installScript.AppendLine("docker exec ollama ollama pull $DEFAULT_MODEL")
         installScript.AppendLine()
         installScript.AppendLine("Write-Host ""Setting up auto-start..."" -ForegroundColor Yellow")
-        installScript.AppendLine("$startupScript = @'")
-        installScript.AppendLine("cd $openWebuiPath")
+        ' This here-string is double-quoted, so the two folder paths are expanded now and written
+        ' into start_ai.ps1, where those variables do not exist.
+        installScript.AppendLine("$startupScript = @""")
+        installScript.AppendLine("cd ""$openWebuiPath""")
         installScript.AppendLine("docker compose up -d")
-        installScript.AppendLine("cd $searxngPath")
+        installScript.AppendLine("cd ""$searxngPath""")
         installScript.AppendLine("docker compose up -d")
-        installScript.AppendLine("'@")
+        installScript.AppendLine("""@")
         installScript.AppendLine("$startupScript | Out-File -FilePath ""$userHome\start_ai.ps1"" -Encoding UTF8")
         installScript.AppendLine()
         ' The task runs start_ai.ps1 at system startup under the current account with the highest
@@ -1319,9 +1326,9 @@ By using this installer, you agree that:
         installScript.AppendLine("Write-Host ""Press any key to exit..."" -ForegroundColor Yellow")
         installScript.AppendLine("$null = $Host.UI.RawUI.ReadKey('NoEcho,IncludeKeyDown')")
 
-        ' File.WriteAllText without an encoding writes UTF-8 without a BOM. The line endings stay
-        ' CRLF, which PowerShell accepts.
-        File.WriteAllText(installScriptPath, installScript.ToString())
+        ' UTF8Encoding(True) writes a BOM, without which Windows PowerShell 5.1 reads the file as
+        ' ANSI and garbles non-ASCII values. The line endings stay CRLF, which PowerShell accepts.
+        File.WriteAllText(installScriptPath, installScript.ToString(), New UTF8Encoding(True))
     End Sub
 
     ''' <summary>

@@ -176,6 +176,21 @@ Public Class Form1Tests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub WindowsInstallerClosesItsHereStringsAndStartsInTheInstallFolders()
+        Dim settings = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SEARXNG-SETUP-=-SEARXNG-settings.yml")
+        File.WriteAllText(settings, "use_default_settings: true")
+        Try
+            GetType(Form1).GetMethod("GenerateWindowsInstaller", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Form, {Target})
+        Finally
+            File.Delete(settings)
+        End Try
+        Dim lines = File.ReadAllLines(Path.Combine(Target, "install.ps1"))
+        Assert.Equal(lines.Count(Function(l) l.EndsWith("= @'")), lines.Count(Function(l) l = "'@"))
+        Dim start = Array.IndexOf(lines, "$startupScript = @""")
+        Assert.Equal({"cd ""$openWebuiPath""", "docker compose up -d", "cd ""$searxngPath""", "docker compose up -d", """@"}, lines.Skip(start + 1).Take(5))
+    End Sub
+
     <Theory>
     <InlineData("MaskedTextBox2", "", "Admin User Name is required.")>
     <InlineData("MaskedTextBox4", "other", "Admin Password and Confirm Password do not match.")>
