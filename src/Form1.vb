@@ -1341,8 +1341,6 @@ By using this installer, you agree that:
     ''' script to resolve.
     ''' </summary>
     Private Function GenerateDockerCompose() As String
-        Dim compose As New StringBuilder()
-
         ' Read the default OPEN-WEBUI-docker-compose.yaml
         Dim baseDir As String = AppDomain.CurrentDomain.BaseDirectory
         ' BaseDirectory is the folder of the running executable, so a template dropped beside it
@@ -1507,8 +1505,6 @@ By using this installer, you agree that:
     ''' default already uses 8080, so for it both Replace calls change nothing.
     ''' </summary>
     Private Function GenerateSearxngCompose() As String
-        Dim compose As New StringBuilder()
-
         ' Read the default SEARXNG-SETUP-docker-compose.yml
         Dim baseDir As String = AppDomain.CurrentDomain.BaseDirectory
         Dim defaultPath As String = Path.Combine(baseDir, "SEARXNG-SETUP-docker-compose.yml")
