@@ -2010,11 +2010,11 @@ docker compose up -d
         MaskedTextBox30.Text = ""
 
         'Set Check/Select values
-        ComboBox1.SelectedIndex = CInt("1")
+        ComboBox1.SelectedIndex = 1
         ' Index 2 of the speed list is "1.00" (after 0.50 and 0.75), and index 0 of the language
         ' list is "en-US", matching Load's defaults.
-        ComboBox3.SelectedIndex = CInt("2")
-        ComboBox4.SelectedIndex = CInt("0")
+        ComboBox3.SelectedIndex = 2
+        ComboBox4.SelectedIndex = 0
         CheckBox1.Checked = False 'Auto Update Webui
         ' Load checks this box, but clearing the form leaves it unchecked, which makes
         ' GenerateDockerCompose remove SHOW_UPDATE_NOTIFICATION.
@@ -2031,9 +2031,9 @@ docker compose up -d
         'Set Check/Select values
         CheckBox1.Checked = True 'Auto Update Webui
         CheckBox2.Checked = True 'Update Notification
-        ComboBox1.SelectedIndex = CInt("1")
-        ComboBox3.SelectedIndex = CInt("2")
-        ComboBox4.SelectedIndex = CInt("0")
+        ComboBox1.SelectedIndex = 1
+        ComboBox3.SelectedIndex = 2
+        ComboBox4.SelectedIndex = 0
 
         'Enter Default Values
         MaskedTextBox2.Text = "AI"
